@@ -30,6 +30,8 @@ Public Class CustomDataGridView
                     If alphakey = False And (keyData >= Keys.A And keyData <= Keys.Z) Then
                         Me.CurrentCell.Value = keyData.ToString
                         Me.BeginEdit(True)
+                        ' Mono reads the new row's values as empty, so the letter also goes into the editor.
+                        Me.EditingControl.Text = keyData.ToString
                         Return MyBase.ProcessDialogKey(Keys.Tab)
                     Else
                         Return True
@@ -45,9 +47,11 @@ Public Class CustomDataGridView
                         Dim objKeyConverter As New KeysConverter
                         Dim strCode As String = objKeyConverter.ConvertToString(keyData)
 
-                        ' Keypad digits convert as "NumPad" plus the digit. Keeping the last
-                        ' character makes them numeric like top-row digits.
-                        If strCode.Length = 7 AndAlso strCode.Substring(0, 6) = "NumPad" Then
+                        ' Keypad digits convert as "NumPad" plus the digit, and under Mono
+                        ' top-row digits as "D" plus the digit. Keeping the last character
+                        ' makes them numeric.
+                        If (strCode.Length = 7 AndAlso strCode.Substring(0, 6) = "NumPad") OrElse _
+                                (strCode.Length = 2 AndAlso strCode(0) = "D") Then
                             strCode = strCode.Last
                         End If
                         'strCode will have the formatted value of the key that has been pressed, after conversion.

@@ -427,7 +427,10 @@ Public Class GTM
     Private Sub DisplayGraphics()
         'Display track graphics
 
-        If m_trkCurrentTrack.Count > 0 Then
+        ' A worker thread hands the drawing to the form's thread.
+        If InvokeRequired Then
+            Invoke(New MethodInvoker(AddressOf DisplayGraphics))
+        ElseIf m_trkCurrentTrack.Count > 0 Then
             If m_blnGraphicsOn Then
                 Dim g As Graphics = Me.CreateGraphics()
                 With g
@@ -1818,8 +1821,8 @@ Public Class GTM
 
                     ' Both tracks are measured from their own start sections at the same distance.
                     ' One point outside the tolerance is enough to end the test with False.
-                    clsSec1 = trkTrack1(m_csStartSection, dblCurrent, m_decStartX, m_decStartY)
-                    clsSec2b = trkTrack2(clsSec2, dblCurrent, m_decStartX, m_decStartY)
+                    clsSec1 = trkTrack1.CalculatePartialTrack(m_csStartSection, dblCurrent, m_decStartX, m_decStartY)
+                    clsSec2b = trkTrack2.CalculatePartialTrack(clsSec2, dblCurrent, m_decStartX, m_decStartY)
                     If Math.Abs(clsSec1.LocationX - clsSec2b.LocationX) < m_trkAllSections.Tolerance AndAlso _
                             Math.Abs(clsSec1.LocationY - clsSec2b.LocationY) < m_trkAllSections.Tolerance Then
                         IsEquivalent = True
@@ -2168,7 +2171,7 @@ Public Class GTM
     Private Sub msViewHelp_Click(sender As Object, e As EventArgs) Handles msViewHelp.Click
         'Views help file.
 
-        Help.ShowHelp(Me, System.AppDomain.CurrentDomain.BaseDirectory & "GTMHelp.chm")
+        gtmHelp.Show()
 
     End Sub
 
@@ -2298,6 +2301,13 @@ Public Class GTM
 
     End Sub
 
+    Private Sub m_cdgLaneCalc_UserAddedRow(sender As Object, e As System.Windows.Forms.DataGridViewRowEventArgs) Handles m_cdgLaneCalc.UserAddedRow
+        'Under Mono a lane typed into the new row is committed after CellEndEdit, and the next new row is added then.
+
+        RecalculateLanes()
+
+    End Sub
+
     Private Sub m_cdgTrackData_RowsRemoved(sender As Object, e As System.Windows.Forms.DataGridViewRowsRemovedEventArgs) Handles m_cdgTrackData.RowsRemoved
 
         If Not EmptyCell() Then     'This is to reset the values each time a row is deleted from gridview.
@@ -2319,7 +2329,6 @@ Public Class GTM
         'Shows the process involved in determination of two tracks' equivalency
 
         m_blnGraphicsOn = True
-        Dim g As Graphics = Me.CreateGraphics()
         m_trkCurrentTrack.Clear()
         m_trkCurrentTrack.CloneTrack(trkTrack1)
         TrackCalc()
@@ -2350,7 +2359,6 @@ Public Class GTM
         m_trkCurrentTrack.Clear()
         m_csStartSection.CloneSection(csStartTemp)
         csStartTemp = Nothing
-        g.Dispose()
 
     End Sub         'ShowEquivalentProcess
 

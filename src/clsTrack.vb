@@ -144,7 +144,7 @@ Public Class clsTrack
         End Get
     End Property
 
-    Public ReadOnly Property TrackLaneLength(ByVal csStartSection As clsSection, ByVal decLanePosition As Decimal) As Decimal ' Property: Returns the total length of a track
+    Public ReadOnly Property TrackLaneLength(ByVal csStartSection As clsSection, Optional ByVal decLanePosition As Decimal = 0) As Decimal ' Property: Returns the total length of a track
         Get
             Dim decTrackLength As Decimal
             Dim csCurrentSection As clsSection
