@@ -24,7 +24,7 @@ Friend Module App
                 Dim thrUi As New Thread(Sub()
                                             Dim appStart As New Global.GraphicTrackMaker.My.MyApplication
                                             CallPrivate(appStart, "OnCreateMainForm")
-                                            m_frmMain = CType(appStart.GetType.GetProperty("MainForm", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(appStart), GTM)
+                                            m_frmMain = CType(appStart.GetType.GetProperty("MainForm", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(appStart), GTM)
                                             m_frmMain.Show()
                                             mreShown.Set()
                                             Application.Run()
@@ -81,13 +81,13 @@ Friend Module App
         Friend Message As String
     End Class
 
+    Private ReadOnly m_lstAnswering As New List(Of Dialog)
+
     ''' <summary>
     ''' Runs actShow and answers the modal dialog that it opens: actFill may fill the dialog in, then
     ''' the button whose text is strButton is clicked, or the dialog is closed when strButton is
     ''' Nothing. The returned Dialog tells what was answered. Of nested calls the inner answers first.
     ''' </summary>
-    Private ReadOnly m_lstAnswering As New List(Of Dialog)
-
     Friend Function Answering(ByVal strButton As String, ByVal actShow As Action, _
                               Optional ByVal actFill As Action(Of Form) = Nothing) As Dialog
         Dim dlgSeen As New Dialog
@@ -222,6 +222,16 @@ Friend Module App
                    End If
                End Sub
     End Function
+
+    ''' <summary>
+    ''' Adds lane rows (lane, position) to the lane grid.
+    ''' </summary>
+    Friend Sub AddLanes(ByVal ParamArray strLanes()() As String)
+        Main.m_cdgLaneCalc.Rows.Add(strLanes.Length)
+        For intRow As Integer = 0 To strLanes.Length - 1
+            Main.m_cdgLaneCalc.Rows(intRow).SetValues(strLanes(intRow))
+        Next
+    End Sub
 
     ''' <summary>
     ''' Replaces the solutions with strTracks.

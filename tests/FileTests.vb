@@ -43,9 +43,7 @@ Public Class FileTests
                 SetPrivate(Main, "m_dblCounter", 5000.0)
                 SetPrivate(Main, "m_dblTotalFound", 3.0)
                 Forms.gtmLaneCalc.msAutoCalc.Checked = False
-                Main.m_cdgLaneCalc.Rows.Add(2)
-                Main.m_cdgLaneCalc.Rows(0).SetValues("1", "0.5")
-                Main.m_cdgLaneCalc.Rows(1).SetValues("2", "2")
+                AddLanes({"1", "0.5"}, {"2", "2"})
                 Try
                     strBefore = State()
                     Answering("Save", Sub() Main.msSaveAs.PerformClick(), Enter("roundtrip.gtm"))

@@ -56,9 +56,7 @@ Public Class GridTests
                 Cell(1, "Length").Value = "15"
                 Main.m_cdgTrackData.CurrentCell = Cell(1, "Length")
                 CallPrivate(Main, "m_cdgTrackData_CellEndEdit", Main.m_cdgTrackData, Nothing)
-                Assert.True(Main.msEdit.Enabled)
-                Assert.True(Main.msTools.Enabled)
-                Assert.True(Main.msWindow.Enabled)
+                Assert.Equal({True, True, True}, {Main.msEdit.Enabled, Main.msTools.Enabled, Main.msWindow.Enabled})
                 NewSet(New String() {"A", "1", "90", "9", "14.137"})
                 Assert.False(Main.msTools.Enabled)
             End Sub)

@@ -12,14 +12,6 @@ Public Class LaneCalcTests
         Return Main.m_cdgLaneCalc.Rows(intRow).Cells.Cast(Of DataGridViewCell).Select(Function(c) If(c.Value Is Nothing, "", CDec(c.Value).ToString("0.000"))).ToArray
     End Function
 
-    Private Sub AddLanes(ByVal ParamArray strLanes()() As String)
-        Main.m_cdgLaneCalc.Rows.Add(strLanes.Length)
-        For intRow As Integer = 0 To strLanes.Length - 1
-            Main.m_cdgLaneCalc.Rows(intRow).Cells(0).Value = strLanes(intRow)(0)
-            Main.m_cdgLaneCalc.Rows(intRow).Cells(1).Value = strLanes(intRow)(1)
-        Next
-    End Sub
-
     <Fact>
     Public Sub AutoCalculateSpreadsTheLanesAndMeasuresThem()
         Dim strLanes()() As String = Nothing

@@ -9,9 +9,7 @@ Public Class StartTests
                 Assert.True(Main.m_cdgTrackData.Visible)
                 Assert.Equal({"SectionName", "Number", "Angle", "Radius", "Length"}, _
                              Main.m_cdgTrackData.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.Name))
-                Assert.False(Main.msEdit.Enabled)
-                Assert.False(Main.msTools.Enabled)
-                Assert.False(Main.msWindow.Enabled)
+                Assert.Equal({False, False, False}, {Main.msEdit.Enabled, Main.msTools.Enabled, Main.msWindow.Enabled})
             End Sub)
     End Sub
 
@@ -24,9 +22,7 @@ Public Class StartTests
                 Assert.Equal(6, cdgGrid.RowCount)
                 Assert.Equal({"A", "6", "90", "9", "14.137"}, cdgGrid.Rows(0).Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value)))
                 Assert.Equal({"G", "1", "0", "NA", "6"}, cdgGrid.Rows(4).Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value)))
-                Assert.True(Main.msEdit.Enabled)
-                Assert.True(Main.msTools.Enabled)
-                Assert.True(Main.msWindow.Enabled)
+                Assert.Equal({True, True, True}, {Main.msEdit.Enabled, Main.msTools.Enabled, Main.msWindow.Enabled})
             End Sub)
     End Sub
 
