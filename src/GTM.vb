@@ -2297,6 +2297,9 @@ Public Class GTM
     Private Sub m_cdgLaneCalc_RowsRemoved(sender As Object, e As System.Windows.Forms.DataGridViewRowsRemovedEventArgs) Handles m_cdgLaneCalc.RowsRemoved
         'Detect row delete and recalculate widths
 
+        ' Under Mono the grid takes its new row out and puts it back each time the Lane Calculator
+        ' opens. While it is out the last lane reads as the new row, so that removal is skipped.
+        If e.RowIndex >= m_cdgLaneCalc.RowCount Then Exit Sub
         RecalculateLanes()
 
     End Sub

@@ -60,4 +60,19 @@ Public Class LaneCalcTests
         Assert.Equal({"1.000", "1.500", "77.124", "0.000"}, strLane)
     End Sub
 
+    <Fact>
+    Public Sub OpeningTheLaneCalculatorAgainKeepsTheSpreadAndMeasuresEveryLane()
+        Dim strLanes()() As String = Nothing
+        Run(Sub() WhileViewingTheOval(Sub()
+                                          AddLanes({"1", Nothing}, {"2", Nothing}, {"3", Nothing})
+                                          For intOpening As Integer = 1 To 2
+                                              Steps(Sub() Main.msLaneCalc.PerformClick(), Sub() Forms.gtmLaneCalc.Close())
+                                          Next
+                                          strLanes = {LaneRow(0), LaneRow(1), LaneRow(2)}
+                                      End Sub))
+        Assert.Equal({"0.750", "1.500", "2.250"}, strLanes.Select(Function(s) s(1)))
+        Assert.Equal({"72.412", "77.124", "81.836"}, strLanes.Select(Function(s) s(2)))
+        Assert.Equal({"0.000", "-4.712", "-9.424"}, strLanes.Select(Function(s) s(3)))
+    End Sub
+
 End Class
