@@ -1194,6 +1194,9 @@ Public Class GTM
                 msPrevious.PerformClick()
             ElseIf e.KeyCode = Keys.Down And msView.Visible Then
                 msNext.PerformClick()
+            ElseIf e.KeyData = msIdentical.ShortcutKeys And msRemoveTrack.Visible Then
+                ' Under Mono the viewing loop's DoEvents passes keys on without running menu shortcuts.
+                msIdentical.PerformClick()
             ElseIf e.KeyCode = Keys.Escape Then
                 Dim blnAnswer As Boolean
                 If bgwSeqential.IsBusy Then

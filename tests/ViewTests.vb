@@ -58,4 +58,14 @@ Public Class ViewTests
         Assert.Equal({ThreeLefts, ThreeLefts, OneLeft}, losLeft("msDifferentEdges"))
     End Sub
 
+    <Fact>
+    Public Sub CtrlDRemovesTheViewedTrack()
+        Run(Sub()
+                NewSet(SmallSet)
+                SetSolutions(ThreeLefts, OneLeft)
+                ViewSolutions(Sub() Press(Keys.Control Or Keys.D))
+            End Sub)
+        Assert.Equal({OneLeft}, Solutions)
+    End Sub
+
 End Class
