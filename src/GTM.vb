@@ -54,6 +54,7 @@ Public Class GTM
     Private m_strSequenceTotal As String
     Private m_utDelegate As UpdateTitleBar = AddressOf UpdateTitleBarMethod        'Delegate 
     Private m_swLoopTime As New Stopwatch
+    Private m_swTitleBar As Stopwatch = Stopwatch.StartNew()
     Private m_strGraphicsToggle() As String
     Private m_strTitleBarToggle() As String
     Private m_blnFirstMark As Boolean = True
@@ -1933,6 +1934,10 @@ Public Class GTM
         'Updates title bar information
 
         If m_blnTitleBarOn And m_blnDoneViewing Then
+            ' While a search runs, the title changes at most ten times a second: each change is work for
+            ' the window manager, and at one per layout it falls behind, so dialogs and clicks wait.
+            If bgwSeqential.IsBusy And m_swTitleBar.ElapsedMilliseconds < 100 Then Exit Sub
+            m_swTitleBar.Restart()
             Dim dblTotalEstimate As Double = Int(m_dblTotalNoLoops / (2 * m_dblCounter / m_dblTotalFound + m_intTotalSections - 1))
             Me.Text = "Count: " & m_dblCounter.ToString & "   Found: " & m_dblReducedFoundCount.ToString & _
                         "   Estimated Total Tracks: " & dblTotalEstimate.ToString & m_strSequenceTotal & strExtraInfo

@@ -28,6 +28,23 @@ Public Class SearchTests
     End Sub
 
     <Fact>
+    Public Sub ARunningSearchChangesTheTitleAtMostTenTimesASecond()
+        Dim intChanges As Integer
+        Dim ehCount As EventHandler = Sub() intChanges += 1
+        Run(Sub()
+                NewSet(SmallSet)
+                Main.msRandom.PerformClick()
+                AddHandler Main.TextChanged, ehCount
+                Dim swRun As Stopwatch = Stopwatch.StartNew()
+                WaitFor(Function() swRun.ElapsedMilliseconds >= 1000)
+                RemoveHandler Main.TextChanged, ehCount
+                Answering("OK", Sub() Main.msCancel.PerformClick())
+                Answering("OK", Sub() WaitFor(Function() Not Busy() AndAlso Main.msFile.Visible))
+            End Sub)
+        Assert.InRange(intChanges, 1, 11)
+    End Sub
+
+    <Fact>
     Public Sub AlwaysRemoveDuplicatesStoresALoopAndItsReverseOnce()
         Run(Sub()
                 SearchSmallSet(True)
