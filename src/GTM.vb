@@ -1934,9 +1934,10 @@ Public Class GTM
         'Updates title bar information
 
         If m_blnTitleBarOn And m_blnDoneViewing Then
-            ' While a search runs, the title changes at most ten times a second: each change is work for
-            ' the window manager, and at one per layout it falls behind, so dialogs and clicks wait.
-            If bgwSeqential.IsBusy And m_swTitleBar.ElapsedMilliseconds < 100 Then Exit Sub
+            ' While a search runs, and in the progress of Remove Unfair Tracks and Remove by edge, the title
+            ' changes at most ten times a second: each change is work for the window manager, and at one
+            ' per layout or track it falls behind, so dialogs and clicks wait.
+            If (bgwSeqential.IsBusy Or strExtraInfo.StartsWith("   Percent complete")) And m_swTitleBar.ElapsedMilliseconds < 100 Then Exit Sub
             m_swTitleBar.Restart()
             Dim dblTotalEstimate As Double = Int(m_dblTotalNoLoops / (2 * m_dblCounter / m_dblTotalFound + m_intTotalSections - 1))
             Me.Text = "Count: " & m_dblCounter.ToString & "   Found: " & m_dblReducedFoundCount.ToString & _

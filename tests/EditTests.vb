@@ -29,6 +29,25 @@ Public Class EditTests
     End Sub
 
     <Fact>
+    Public Sub RemoveUnfairOnManyTracksChangesTheTitleAtMostTenTimesASecond()
+        Dim intChanges As Integer
+        Dim ehCount As EventHandler = Sub() intChanges += 1
+        Dim swRun As Stopwatch = Nothing
+        Run(Sub()
+                NewSet(SmallSet)
+                SetSolutions(Enumerable.Repeat({ViewTests.ThreeLefts, ViewTests.Fair}, 2500).SelectMany(Function(strPair) strPair).ToArray)
+                AddHandler Main.TextChanged, ehCount
+                swRun = Stopwatch.StartNew()
+                Main.msRemoveUnfair.PerformClick()
+                WaitFor(Function() Not Busy() AndAlso Main.msFile.Visible)
+                swRun.Stop()
+                RemoveHandler Main.TextChanged, ehCount
+                Assert.Equal(2500, Solutions.Count)
+            End Sub)
+        Assert.InRange(intChanges, 1, 4 + 10 * swRun.Elapsed.TotalSeconds)
+    End Sub
+
+    <Fact>
     Public Sub RemoveSomewhatSimilarTracks()
         Dim intClosed, intExamples, intShown, intDone As Integer
         Dim decTolerance As Decimal
