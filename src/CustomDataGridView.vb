@@ -25,11 +25,12 @@ Public Class CustomDataGridView
                         End If
                     Next
                     ' Keys.A to Keys.Z are contiguous, and a key with modifiers falls outside that
-                    ' range. An accepted letter is written, editing begins, and Tab moves on.
-                    ' Every other key in this column, Return and Tab included, is swallowed.
+                    ' range. Editing begins, an accepted letter is written, and Tab moves on; Cancel on
+                    ' the save prompt keeps the name. Every other key in this column, Return and Tab
+                    ' included, is swallowed.
                     If alphakey = False And (keyData >= Keys.A And keyData <= Keys.Z) Then
+                        If Not Me.BeginEdit(True) Then Return True
                         Me.CurrentCell.Value = keyData.ToString
-                        Me.BeginEdit(True)
                         ' Mono reads the new row's values as empty, so the letter also goes into the editor.
                         Me.EditingControl.Text = keyData.ToString
                         Return MyBase.ProcessDialogKey(Keys.Tab)
@@ -42,7 +43,9 @@ Public Class CustomDataGridView
                     'Lane columns accept only integral values
                     'All other columns accept numbers with a Dot(.) and upto two decimal places
 
-                    If Not (keyData = Keys.Return Or keyData = Keys.Tab) Then
+                    If Not (keyData = Keys.Return Or keyData = Keys.Tab Or keyData = (Keys.Shift Or Keys.Tab) Or _
+                            keyData = Keys.Escape Or keyData = Keys.Back Or keyData = Keys.Delete Or _
+                            (keyData >= Keys.Left And keyData <= Keys.Down)) Then
 
                         Dim objKeyConverter As New KeysConverter
                         Dim strCode As String = objKeyConverter.ConvertToString(keyData)
@@ -83,7 +86,10 @@ Public Class CustomDataGridView
         Else
             Return True
         End If
-        Return MyBase.ProcessDialogKey(keyData)
+        Dim blnHandled As Boolean = MyBase.ProcessDialogKey(keyData)
+        ' Under Mono the grid loses the keyboard when Escape takes the editor away.
+        If keyData = Keys.Escape Then Me.Focus()
+        Return blnHandled
     End Function
     Protected Overrides Function ProcessDataGridViewKey(ByVal e As System.Windows.Forms.KeyEventArgs) As Boolean
         If Me.Visible = True Then

@@ -100,7 +100,8 @@ Public Class GTM
     End Sub     'msCancel_Click
 
     ''' <summary>
-    ''' Returns False only when the user chooses Cancel. Callers then stop what they were doing.
+    ''' Returns False when the user chooses Cancel, here or in the save dialog. Callers then stop what
+    ''' they were doing.
     ''' </summary>
     Private Function SaveChanges() As Boolean
         'Boolean to see whether changes are saved.
@@ -116,6 +117,7 @@ Public Class GTM
                 "Save changes?", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
             If dlgrAnswer = DialogResult.Yes Then
                 msSaveAs.PerformClick()
+                Return Not m_blnChange
             ElseIf dlgrAnswer = DialogResult.Cancel Then
                 Return False
             End If
@@ -892,6 +894,9 @@ Public Class GTM
     Private Sub msOpen_Click(sender As System.Object, e As System.EventArgs) Handles msOpen.Click   'Open a previously saved file
 
         msGridView.PerformClick()
+        ' Cancel keeps the set. Otherwise it is saved or given up, so New does not ask again.
+        If Not SaveChanges() Then Exit Sub
+        m_blnChange = False
         msNew.PerformClick()
 
         If Not Directory.Exists(System.AppDomain.CurrentDomain.BaseDirectory & "Saved Files\") Then
@@ -1232,12 +1237,13 @@ Public Class GTM
     End Sub
 
     ''' <summary>
-    ''' Ending the edit clears the solutions, so the user is asked to save them first.
+    ''' Ending the edit clears the solutions, so the user is asked to save them first. Cancel leaves
+    ''' the cell unedited.
     ''' </summary>
     Private Sub m_cdgTrackData_CellBeginEdit(sender As Object, e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles m_cdgTrackData.CellBeginEdit
 
         If m_losFoundTracks.Count > 0 Then
-            SaveChanges()
+            e.Cancel = Not SaveChanges()
         End If
 
     End Sub
@@ -1940,6 +1946,8 @@ Public Class GTM
             If (bgwSeqential.IsBusy Or strExtraInfo.StartsWith("   Percent complete")) And m_swTitleBar.ElapsedMilliseconds < 100 Then Exit Sub
             m_swTitleBar.Restart()
             Dim dblTotalEstimate As Double = Int(m_dblTotalNoLoops / (2 * m_dblCounter / m_dblTotalFound + m_intTotalSections - 1))
+            ' With no count either, the divisor is 0 / 0; the estimate is still 0.
+            If m_dblTotalFound = 0 Then dblTotalEstimate = 0
             Me.Text = "Count: " & m_dblCounter.ToString & "   Found: " & m_dblReducedFoundCount.ToString & _
                         "   Estimated Total Tracks: " & dblTotalEstimate.ToString & m_strSequenceTotal & strExtraInfo
         End If
@@ -1982,16 +1990,19 @@ Public Class GTM
     Private Sub msRemoveSimilar_Click(sender As Object, e As EventArgs) Handles msRemoveSimilar.Click
         'Removes similar tracks
 
-        m_decSavedTolerance = m_decTolerance
-
         gtmRemoveSimilar.tbSetTolerance.SetRange(10, 100)
         gtmRemoveSimilar.tbSetTolerance.TickFrequency = 10
         gtmRemoveSimilar.ShowDialog()
         TrackCalc()
-        If Not gtmRemoveSimilar.m_blnCancel Then
+        ' Only a run that starts puts the tolerance back, so only then is it changed.
+        If Not gtmRemoveSimilar.m_blnCancel And m_losFoundTracks.Count > 1 Then
+            m_decSavedTolerance = m_decTolerance
             m_decTolerance = m_decWidth * gtmRemoveSimilar.tbSetTolerance.Value / 10
             CreateListOfSections()
             msRemoveEquivalent_Click(msRemoveSimilar, Nothing)
+        Else
+            ' Nor is an example shown, so a later Remove Equivalent removes again.
+            m_blnExample = False
         End If
 
     End Sub             'msRemoveSimilar_Click
@@ -2216,7 +2227,9 @@ Public Class GTM
                 If Not (row.IsNewRow OrElse _
                         (Not IsNothing(row.Cells(0).Value) AndAlso Not row.Cells(0).Value.ToString = "") OrElse _
                         (Not IsNothing(row.Cells(1).Value) AndAlso Not row.Cells(1).Value.ToString = "")) Then
-                    .Rows.Remove(row)
+                    ' Taken out once the edit has ended: the grid refuses to lose the row in its own
+                    ' end of edit, and the rows are still being enumerated.
+                    .BeginInvoke(New MethodInvoker(Sub() m_cdgLaneCalc.Rows.Remove(row)))
                 End If
             Next
 
@@ -2381,6 +2394,7 @@ Public Class GTM
         m_decStartY = CType(UnscaleY(Me.Height) / 2, Decimal)
         Dim bmpTemp As New Bitmap(Me.ClientRectangle.Width, UnscaleY(Me.ClientRectangle.Height), _
                                 System.Drawing.Imaging.PixelFormat.Format32bppPArgb)
+        m_bmpDrawingSurface.Dispose()
         m_bmpDrawingSurface = CType(bmpTemp.Clone(), Bitmap)
         bmpTemp.Dispose()
         bmpTemp = Nothing

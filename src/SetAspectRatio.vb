@@ -95,6 +95,11 @@ Public Class SetAspectRatio
         l_grfxTemp = Nothing
     End Sub
 
+    Private Sub SetAspectRatio_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        ' Load makes a new surface each time the form opens.
+        m_bmpDrawingSurface.Dispose()
+    End Sub
+
     Private Sub SetAspectRatio_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Invalidate()
     End Sub

@@ -324,7 +324,7 @@ Public Class clsSection
         '[in]decRatio               Scales sections, for example: 1.41, to resize in the ratio 1:1.41,(21* 1.41=29)
         'Called by ResizeTrack
         'Only body size of straight and curved sections are resized.
-        If ((Width * decRatio * ScaleFactor) > decMinWidth) Then
+        If ((Width * decRatio) > decMinWidth) Then
             ' Only ScaleFactor changes, so length and width scale together. If the test fails the
             ' section is left as is, so repeated shrinking stops once it would reach decMinWidth.
             ' Width here already includes ScaleFactor.
@@ -348,6 +348,7 @@ Public Class clsSection
             ' Both sections then refer to the same Brush object.
             .TrackColor = secSection.TrackColor
             .CenterLineColor = secSection.CenterLineColor
+            .TrackEdge = secSection.TrackEdge
         End With
     End Sub
 End Class

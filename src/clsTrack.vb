@@ -54,6 +54,7 @@ Public Class clsTrack
 
             Dim csPartialSection As New clsSection
             csPartialSection.CloneSection(csStartSection)
+            Dim grfGraphic As Graphics = GTM.CreateGraphics
 
             With csPartialSection
                 .LocationX = decStartX
@@ -93,7 +94,7 @@ Public Class clsTrack
                 .LocationX = decNextX
                 .LocationY = decNextY
                 .Orientation = decNextOrientation
-                .DrawSection(GTM.CreateGraphics, blnGraphics)
+                .DrawSection(grfGraphic, blnGraphics)
                 decNextX = .LocationX
                 decNextY = .LocationY
                 decNextOrientation = .Orientation
@@ -128,7 +129,7 @@ Public Class clsTrack
                         .LocationX = decNextX
                         .LocationY = decNextY
                         .Orientation = decNextOrientation
-                        .DrawSection(GTM.CreateGraphics, blnGraphics)
+                        .DrawSection(grfGraphic, blnGraphics)
                         decNextX = .LocationX
                         decNextY = .LocationY
                         decNextOrientation = .Orientation
@@ -140,6 +141,7 @@ Public Class clsTrack
                     Exit For
                 End If
             Next
+            grfGraphic.Dispose()
             Return csPartialSection
         End Get
     End Property
@@ -288,18 +290,20 @@ Public Class clsTrack
     ''' </summary>
     Public Sub PaintTrack(ByVal sdbTrackColor As Brush, ByVal sdcCenterLineColor As Color, _
                           ByVal csStarSection As clsSection)
+        Dim grfGraphic As Graphics = GTM.CreateGraphics
         With csStarSection
             .TrackColor = sdbTrackColor
             .CenterLineColor = sdcCenterLineColor
-            .DrawSection(GTM.CreateGraphics)
+            .DrawSection(grfGraphic)
         End With
         For Each csCurrentSection As clsSection In Me
             With csCurrentSection
                 .TrackColor = sdbTrackColor
                 .CenterLineColor = sdcCenterLineColor
-                .DrawSection(GTM.CreateGraphics)
+                .DrawSection(grfGraphic)
             End With
         Next
+        grfGraphic.Dispose()
 
     End Sub
 

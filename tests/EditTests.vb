@@ -71,6 +71,27 @@ Public Class EditTests
                 WaitFor(Function() Not Busy())
                 intDone = Solutions.Count
                 decTolerance = CDec(GetPrivate(Main, "m_decTolerance"))
+
+                ' A closed dialog leaves a tolerance chosen later in place after Remove Equivalent.
+                SetSolutions(Oval, OvalFromC)
+                Answering(Nothing, Sub() Main.msRemoveSimilar.PerformClick())
+                Main.Tolerance.SelectedIndex = 2
+                CallPrivate(Main.Tolerance, "OnDropDownClosed", EventArgs.Empty)
+                Main.msRemoveEquivalent.PerformClick()
+                WaitFor(Function() Not Busy())
+                Assert.Equal(1D, CDec(GetPrivate(Main, "m_decTolerance")))
+                ' With one track left nothing runs, and the tolerance stays.
+                Answering("Do it", Sub() Main.msRemoveSimilar.PerformClick(), Sub(frm) CType(frm, gtmRemoveSimilar).tbSetTolerance.Value = 20)
+                Assert.Equal(1D, CDec(GetPrivate(Main, "m_decTolerance")))
+                ' Nor after Show Examples, so a later Remove Equivalent still removes.
+                Answering("Show Examples", Sub() Main.msRemoveSimilar.PerformClick())
+                SetSolutions(Oval, OvalFromC)
+                Main.msRemoveEquivalent.PerformClick()
+                WaitFor(Function()
+                            If CBool(GetPrivate(Main, "m_blnPause")) Then Press(Keys.Down)
+                            Return Not Busy()
+                        End Function)
+                Assert.Single(Solutions)
             End Sub)
         Assert.Equal(2, intClosed)
         Assert.Equal(2, intExamples)

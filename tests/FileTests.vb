@@ -72,9 +72,23 @@ Public Class FileTests
     Public Sub NewAsksToSaveChangesFirst()
         Dim intRowsKept, intRowsLeft As Integer
         Dim dlgCancel As Dialog = Nothing
+        File.Delete(m_strSaved & "sample.gtm")
         Run(Sub()
+                SetPrivate(Main, "m_blnChange", False)
+                Main.msSample.PerformClick()
+                Answering("Save", Sub() Main.msSaveAs.PerformClick(), Enter("sample.gtm"))
                 SearchSmallSet(True)
                 dlgCancel = Answering("Cancel", Sub() Main.msNew.PerformClick())
+                ' Yes and then Cancel in the save dialog, or Cancel before opening a file or editing a
+                ' cell, keep the set too.
+                Answering("Cancel", Sub() Answering("Yes", Sub() Main.msNew.PerformClick()))
+                Answering("Open", Sub() Answering("Cancel", Sub() Main.msOpen.PerformClick()), Enter("sample.gtm"))
+                Main.m_cdgTrackData.CurrentCell = Main.m_cdgTrackData.Rows(0).Cells("Angle")
+                Answering("Cancel", Sub() Main.m_cdgTrackData.BeginEdit(True))
+                Assert.False(Main.m_cdgTrackData.IsCurrentCellInEditMode)
+                Main.m_cdgTrackData.CurrentCell = Main.m_cdgTrackData.Rows(0).Cells("SectionName")
+                Answering("Cancel", Sub() CallPrivate(Main.m_cdgTrackData, "ProcessDialogKey", Keys.K))
+                Assert.Equal("A", Main.m_cdgTrackData.CurrentCell.Value)
                 intRowsKept = Main.m_cdgTrackData.RowCount
                 Assert.Single(Solutions)
                 Answering("No", Sub() Main.msNew.PerformClick())

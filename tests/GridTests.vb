@@ -22,6 +22,16 @@ Public Class GridTests
                 Assert.True(Refused(Keys.A))
                 Assert.True(Refused(Keys.D6 Or Keys.Shift))
 
+                ' Escape undoes an edit and Shift+Tab goes back a column.
+                cdgGrid.CurrentCell = Cell(0, "Angle")
+                cdgGrid.BeginEdit(True)
+                cdgGrid.EditingControl.Text = "45"
+                Refused(Keys.Escape)
+                Assert.False(cdgGrid.IsCurrentCellInEditMode)
+                Assert.Equal("90", Cell(0, "Angle").Value)
+                Refused(Keys.Shift Or Keys.Tab)
+                Assert.Equal("Number", cdgGrid.CurrentCell.OwningColumn.Name)
+
                 ' A letter already in use stays out; a new one goes into the new row and moves on.
                 cdgGrid.CurrentCell = Cell(2, "SectionName")
                 Refused(Keys.C)

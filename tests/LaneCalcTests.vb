@@ -61,6 +61,33 @@ Public Class LaneCalcTests
     End Sub
 
     <Fact>
+    Public Sub ALaneWhoseCellsAreClearedIsRemoved()
+        Dim strLanes()() As String = Nothing
+        Run(Sub() WhileViewingTheOval(Sub()
+                                          Dim cdgLanes As CustomDataGridView = Main.m_cdgLaneCalc
+                                          Forms.gtmLaneCalc.msAutoCalc.Checked = False
+                                          Try
+                                              AddLanes({"1", "1"}, {"2", "2"}, {"3", "2.5"})
+                                              Steps(Sub() Main.msLaneCalc.PerformClick(), _
+                                                    Sub()
+                                                        For Each intColumn As Integer In {0, 1}
+                                                            cdgLanes.CurrentCell = cdgLanes.Rows(1).Cells(intColumn)
+                                                            cdgLanes.BeginEdit(True)
+                                                            cdgLanes.EditingControl.Text = ""
+                                                            CallPrivate(cdgLanes, "ProcessDialogKey", Keys.Tab)
+                                                        Next
+                                                    End Sub, _
+                                                    Sub() Forms.gtmLaneCalc.Close())
+                                              strLanes = Enumerable.Range(0, cdgLanes.RowCount - 1).Select(AddressOf LaneRow).ToArray
+                                          Finally
+                                              Forms.gtmLaneCalc.msAutoCalc.Checked = True
+                                          End Try
+                                      End Sub))
+        Assert.Equal({"1.000", "3.000"}, strLanes.Select(Function(s) s(0)))
+        Assert.Equal({"0.000", "-9.425"}, strLanes.Select(Function(s) s(3)))
+    End Sub
+
+    <Fact>
     Public Sub OpeningTheLaneCalculatorAgainKeepsTheSpreadAndMeasuresEveryLane()
         Dim strLanes()() As String = Nothing
         Run(Sub() WhileViewingTheOval(Sub()

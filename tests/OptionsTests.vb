@@ -77,7 +77,7 @@ Public Class OptionsTests
 
     <Fact>
     Public Sub ZoomScalesEverySection()
-        Dim decStart(2), decPool(2) As Decimal
+        Dim decStart(2), decPool(2), decWidth As Decimal
         Run(Sub()
                 NewSet(SmallSet)
                 For Each itmZoom As ToolStripMenuItem In {Nothing, Main.msZoomIn, Main.msZoomOut}
@@ -86,7 +86,13 @@ Public Class OptionsTests
                     decStart(intStep) = StartSection.ScaleFactor
                     decPool(intStep) = Pool.Select(Function(s) s.ScaleFactor).Distinct.Single
                 Next
+                ' Zooming out stops at the last step that keeps the drawn width above width / 6.
+                For intStep As Integer = 1 To 60
+                    Main.msZoomOut.PerformClick()
+                Next
+                decWidth = StartSection.Width
             End Sub)
+        Assert.InRange(decWidth, 0.5D, 0.5D / 0.9D)
         Assert.Equal(decStart(0), decPool(0))
         Assert.Equal(Math.Round(decStart(0) / 0.9D, 10), Math.Round(decStart(1), 10))
         Assert.Equal(Math.Round(decStart(1) * 0.9D, 10), Math.Round(decStart(2), 10))
