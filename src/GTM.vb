@@ -168,11 +168,8 @@ Public Class GTM
 
         ' The bitmap uses unscaled Y and DisplayGraphics compresses it back. Example at a 4:3
         ' aspect: client height 300 gives a bitmap 400 high, drawn at 0.75.
-        Dim bmpTemp As New Bitmap(Me.ClientRectangle.Width, UnscaleY(Me.ClientRectangle.Height), _
+        m_bmpDrawingSurface = New Bitmap(Me.ClientRectangle.Width, UnscaleY(Me.ClientRectangle.Height), _
                             System.Drawing.Imaging.PixelFormat.Format32bppPArgb)
-        m_bmpDrawingSurface = CType(bmpTemp.Clone(), Bitmap)
-        bmpTemp.Dispose()
-        bmpTemp = Nothing
         Tolerance.Text = "Tolerance"
         SetToleranceComboBox()
         m_sdbTrackColor = Brushes.Gray
@@ -394,7 +391,7 @@ Public Class GTM
             losSectionNumber = Nothing
             If m_decWidth >= m_decMaxWidth Then
                 MessageBox.Show("Your track width (" & m_decWidth.ToString & ") exceeds the average section " & _
-                                    "width (" & CType(Math.Round(m_decMaxWidth, 1), Decimal).ToString & ")", _
+                                    "width (" & Math.Round(m_decMaxWidth, 1).ToString & ")", _
                                     "Warning", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
         End If
@@ -593,11 +590,10 @@ Public Class GTM
                 For Each strName As String In losSet
                     m_strName = strName
                     Dim clsSecND1 As New clsSection
-                    Dim clsSecAD1 As New clsSection
                     ' Find returns the first pool section with the name in m_strName, so m_strName
                     ' has to be set just before. The direction change is applied to clsSecND1, the
                     ' section added to the current track, not to the pool entry.
-                    clsSecAD1 = m_trkAllSections.Find(AddressOf CurrentSection)
+                    Dim clsSecAD1 As clsSection = m_trkAllSections.Find(AddressOf CurrentSection)
                     clsSecND1.CloneSection(clsSecAD1)
                     m_trkCurrentTrack.Add(clsSecND1)
                     If Not clsSecND1.Angle = 0 Then
@@ -626,8 +622,7 @@ Public Class GTM
             For Each strName As String In losSet
                 m_strName = strName
                 Dim clsSecND1 As New clsSection
-                Dim clsSecAD1 As New clsSection
-                clsSecAD1 = m_trkAllSections.Find(AddressOf CurrentSection)
+                Dim clsSecAD1 As clsSection = m_trkAllSections.Find(AddressOf CurrentSection)
                 clsSecND1.CloneSection(clsSecAD1)
                 m_trkCurrentTrack.Add(clsSecND1)
                 If Not clsSecND1.Angle = 0 Then
@@ -947,10 +942,7 @@ Public Class GTM
             If m_decTolerance > m_decWidth Or m_decTolerance < m_decMinWidth Then
                 m_decTolerance = Math.Round(m_decMinWidth, 2)
             End If
-            Dim myBrush As New SolidBrush(Color.FromArgb(CInt(srRead.ReadLine)))
-            m_sdbTrackColor = CType(myBrush.Clone, Brush)
-            myBrush.Dispose()
-            myBrush = Nothing
+            m_sdbTrackColor = New SolidBrush(Color.FromArgb(CInt(srRead.ReadLine)))
             m_sdcCenterLineColor = Color.FromArgb(CInt(srRead.ReadLine))
             Dim intNumberOfRows As Integer = srRead.ReadLine
             If intNumberOfRows > 0 Then
@@ -1341,7 +1333,7 @@ Public Class GTM
 
         If strPreviewCellValue.Contains(".") Then
             strPreviewCellValue = strPreviewCellValue.TrimEnd("0"c)
-            If CType(strPreviewCellValue.Last, String) = "." Then
+            If strPreviewCellValue.Last = "."c Then
                 strPreviewCellValue = strPreviewCellValue.TrimEnd("."c)
             End If
         End If
@@ -1586,12 +1578,12 @@ Public Class GTM
                 m_blnViewingOne = True
                 CreateCurrentTrack(m_losFoundTracks(m_intViewingIndex))        'setting track from found tracks
                 TrackCalc()
-                Me.Text = "Viewing number " & CType((m_intViewingIndex + 1), Integer).ToString & _
-                            "   Out of " & CType(m_losFoundTracks.Count, Integer).ToString & _
+                Me.Text = "Viewing number " & (m_intViewingIndex + 1).ToString & _
+                            "   Out of " & m_losFoundTracks.Count.ToString & _
                             "   Left edge length = " & _
-                            CType(Math.Round(m_trkCurrentTrack.TrackLaneLength(m_csStartSection), 3), Decimal).ToString & _
+                            Math.Round(m_trkCurrentTrack.TrackLaneLength(m_csStartSection), 3).ToString & _
                             "   Right edge length = " & _
-                            CType(Math.Round(m_trkCurrentTrack.TrackLaneLength(m_csStartSection, m_decWidth), 3), Decimal).ToString
+                            Math.Round(m_trkCurrentTrack.TrackLaneLength(m_csStartSection, m_decWidth), 3).ToString
 
                 Do
                     Application.DoEvents()
@@ -1813,7 +1805,7 @@ Public Class GTM
                 CreateCurrentTrack(strTrack2)
                 trkTrack2.CloneTrack(m_trkCurrentTrack)
 
-                Dim clsSec2 As New clsSection
+                Dim clsSec2 As clsSection
                 m_strName = strTrack2.First
                 ' CreateCurrentTrack adds sections in string order, so the first match by name is
                 ' the first section. That section is taken out and used as the start of track 2.
@@ -2031,10 +2023,7 @@ Public Class GTM
 
         If cdColor.ShowDialog() = Windows.Forms.DialogResult.OK Then
             m_blnChange = True
-            Dim myBrush As New SolidBrush(cdColor.Color)
-            m_sdbTrackColor = CType(myBrush.Clone, Brush)
-            myBrush.Dispose()
-            myBrush = Nothing
+            m_sdbTrackColor = New SolidBrush(cdColor.Color)
             ' Each section keeps the colour it was built with, so the pool has to be rebuilt for
             ' the new colour to appear.
             CreateListOfSections()
@@ -2144,8 +2133,7 @@ Public Class GTM
                 If Not strChar = "1" AndAlso Not strChar = "2" Then
                     m_strName = strChar
                     Dim clsSecND1 As New clsSection
-                    Dim clsSecAD1 As New clsSection
-                    clsSecAD1 = m_trkAllSections.Find(AddressOf CurrentSection)
+                    Dim clsSecAD1 As clsSection = m_trkAllSections.Find(AddressOf CurrentSection)
                     clsSecND1.CloneSection(clsSecAD1)
                     m_trkCurrentTrack.Add(clsSecND1)
                     clsSecND1 = Nothing
@@ -2247,7 +2235,7 @@ Public Class GTM
 
         If strPreviewCellValue.Contains(".") Then
             strPreviewCellValue = strPreviewCellValue.TrimEnd("0"c)
-            If CType(strPreviewCellValue.Last, String) = "." Then
+            If strPreviewCellValue.Last = "."c Then
                 strPreviewCellValue = strPreviewCellValue.TrimEnd("."c)
             End If
         End If
@@ -2391,13 +2379,9 @@ Public Class GTM
         'Sets aspect ratio between width and height
 
         SetAspectRatio.ShowDialog()
-        m_decStartY = CType(UnscaleY(Me.Height) / 2, Decimal)
-        Dim bmpTemp As New Bitmap(Me.ClientRectangle.Width, UnscaleY(Me.ClientRectangle.Height), _
-                                System.Drawing.Imaging.PixelFormat.Format32bppPArgb)
         m_bmpDrawingSurface.Dispose()
-        m_bmpDrawingSurface = CType(bmpTemp.Clone(), Bitmap)
-        bmpTemp.Dispose()
-        bmpTemp = Nothing
+        m_bmpDrawingSurface = New Bitmap(Me.ClientRectangle.Width, UnscaleY(Me.ClientRectangle.Height), _
+                                System.Drawing.Imaging.PixelFormat.Format32bppPArgb)
         m_decStartX = CType(Me.Width / 2, Decimal)
         m_decStartY = CType(UnscaleY(Me.Height) / 2, Decimal)
         CreateListOfSections()

@@ -8,7 +8,7 @@ Public Class Recipe
         '-----------------------------------
         Me.WindowState = FormWindowState.Normal
         ' Pins the always-on-top recipe window to the screen's top-left corner, kept narrow.
-        Me.Location = New Point With {.X = 0, .Y = 0}
+        Me.Location = New Point(0, 0)
         Me.Width = 10
     End Sub
 End Class

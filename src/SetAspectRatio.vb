@@ -33,12 +33,9 @@ Public Class SetAspectRatio
         '-----------------------------------
         'setup drawing surface- bmpDrawingSurface
         '-----------------------------------
-        Dim l_bmpTemp As New Bitmap(500, 300, System.Drawing.Imaging.PixelFormat.Format32bppPArgb)
         ' The surface is 500 by 300, the largest width and height the sliders allow, so the
         ' rectangle always fits.
-        m_bmpDrawingSurface = CType(l_bmpTemp.Clone(), Bitmap)
-        l_bmpTemp.Dispose()
-        l_bmpTemp = Nothing
+        m_bmpDrawingSurface = New Bitmap(500, 300, System.Drawing.Imaging.PixelFormat.Format32bppPArgb)
 
     End Sub
 
@@ -89,7 +86,7 @@ Public Class SetAspectRatio
         '-----------------------------------
         'draw bitmap onto form at location 75,75
         '-----------------------------------
-        l_grfxTemp.DrawImageUnscaled(CType(m_bmpDrawingSurface, Image), 75, 75)
+        l_grfxTemp.DrawImageUnscaled(m_bmpDrawingSurface, 75, 75)
 
         l_grfxTemp.Dispose()
         l_grfxTemp = Nothing

@@ -228,14 +228,12 @@ Public Class clsSection
                 pntStartPoint.X = LocationX
                 pntStartPoint.Y = LocationY
                 Dim sdpPen1 As New System.Drawing.Pen(TrackColor, Width)
-                Dim sdpPen2 As System.Drawing.Pen
                 Dim sdpPen3 As System.Drawing.Pen
                 ' The centre dash is 15% of the width and the edge pen is 120%; Width 20 gives 3
                 ' and 24 pixels. Drawing the edge first and the body over it leaves a 10% border
                 ' on each side.
-                Dim sdcDashPen As New System.Drawing.Pen(CenterLineColor, CDec(Math.Round(0.15 * Width, 0)))
-                sdcDashPen.DashStyle = Drawing2D.DashStyle.Dash
-                sdpPen2 = sdcDashPen
+                Dim sdpPen2 As New System.Drawing.Pen(CenterLineColor, CDec(Math.Round(0.15 * Width, 0)))
+                sdpPen2.DashStyle = Drawing2D.DashStyle.Dash
                 sdpPen3 = New System.Drawing.Pen(TrackEdge, CDec(Math.Round(1.2 * Width, 0)))
                 pntEndPoint.X = decNextLocationX
                 pntEndPoint.Y = decNextLocationY
@@ -270,11 +268,9 @@ Public Class clsSection
                 pntStartPoint.X = LocationX
                 pntStartPoint.Y = LocationY
                 Dim sdpPen1 As System.Drawing.Pen = New Pen(TrackColor, Width)
-                Dim sdpPen2 As System.Drawing.Pen
                 Dim sdpPen3 As System.Drawing.Pen
-                Dim sdcDashPen As New System.Drawing.Pen(CenterLineColor, CDec(Math.Round(0.15 * Width, 0)))
-                sdcDashPen.DashStyle = Drawing2D.DashStyle.Dash
-                sdpPen2 = sdcDashPen
+                Dim sdpPen2 As New System.Drawing.Pen(CenterLineColor, CDec(Math.Round(0.15 * Width, 0)))
+                sdpPen2.DashStyle = Drawing2D.DashStyle.Dash
                 sdpPen3 = New System.Drawing.Pen(TrackEdge, CDec(Math.Round(1.2 * Width, 0)))
                 ' Rectangle takes integers, so the radius and diameter become whole pixels here.
                 Dim intDiaCurve As Integer = 2 * Radius

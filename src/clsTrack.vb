@@ -120,8 +120,6 @@ Public Class clsTrack
                     End If
                     With csPartialSection
                         .CloneSection(csCurrentSection)
-                    End With
-                    With csPartialSection
                         If .Angle <> 0 Then
                             .Angle = Sign(.Angle) * (decLengthPartialSection / .Radius) * c_decRadToDeg * .ScaleFactor
                         End If
