@@ -64,7 +64,7 @@ Public Class GTM
     ''' 0 means no tolerance is waiting to be restored.
     ''' </summary>
     Private m_decSavedTolerance As Decimal
-    Private Const c_decDegToRad As Decimal = 0.0174532925199433D
+    Private Const c_decDegToRad As Decimal = Math.PI / 180
 
     ''' <summary>
     ''' Only the first busy worker is asked to cancel. Setting m_blnDoneViewing also ends the
@@ -1386,9 +1386,9 @@ Public Class GTM
             End If
         Next
         If m_cdgTrackData.RowCount = 2 AndAlso _
-            Not IsNothing(m_cdgTrackData.Rows(0).Cells(1).Value) AndAlso _
-            Not m_cdgTrackData.Rows(0).Cells(1).Value.ToString = "" AndAlso _
-            CType(m_cdgTrackData.Rows(0).Cells(1).Value, Decimal) = 1 Then
+            Not IsNothing(m_cdgTrackData.Rows(0).Cells("Number").Value) AndAlso _
+            Not m_cdgTrackData.Rows(0).Cells("Number").Value.ToString = "" AndAlso _
+            CType(m_cdgTrackData.Rows(0).Cells("Number").Value, Decimal) = 1 Then
             EmptyCell = True
         End If
 
