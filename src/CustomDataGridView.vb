@@ -8,7 +8,7 @@ Public Class CustomDataGridView
     ''' Returning True marks the key as handled, so the grid never acts on it.
     ''' </summary>
     Protected Overrides Function ProcessDialogKey(ByVal keyData As System.Windows.Forms.Keys) As Boolean
-        Dim alphakey As Boolean = False
+        Dim blnUsedLetter As Boolean = False
         If Me.Visible = True Then
 
             If Not IsNothing(Me.CurrentCell) Then
@@ -19,7 +19,7 @@ Public Class CustomDataGridView
                             ' A letter already used as a section name in any row, the current one
                             ' included, is refused.
                             If keyData.ToString = dgvrRow.Cells("SectionName").Value.ToString Then
-                                alphakey = True
+                                blnUsedLetter = True
                                 Exit For
                             End If
                         End If
@@ -28,7 +28,7 @@ Public Class CustomDataGridView
                     ' range. Editing begins, an accepted letter is written, and Tab moves on; Cancel on
                     ' the save prompt keeps the name. Every other key in this column, Return and Tab
                     ' included, is swallowed.
-                    If alphakey = False And (keyData >= Keys.A And keyData <= Keys.Z) Then
+                    If blnUsedLetter = False And (keyData >= Keys.A And keyData <= Keys.Z) Then
                         If Not Me.BeginEdit(True) Then Return True
                         Me.CurrentCell.Value = keyData.ToString
                         ' Mono reads the new row's values as empty, so the letter also goes into the editor.

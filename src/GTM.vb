@@ -374,8 +374,8 @@ Public Class GTM
             '----Also it shows total number of possible sequence when using a sequence search
 
             Dim dblUpper As Double = 1
-            For Each loopA As Integer In losSectionNumber
-                dblUpper *= Factorial(loopA)
+            For Each intNumber As Integer In losSectionNumber
+                dblUpper *= Factorial(intNumber)
             Next                    'Multiplies together the factorials for duplicate sections
             Dim dblLower As Double = (2 ^ m_intCurveCount)      'Number of direction combinations of the curves
             m_intTotalSections = losSectionNumber.Sum
@@ -385,8 +385,8 @@ Public Class GTM
             m_strOriginalSet = ""
             ' One character per pool piece, in pool order. The sequential search permutes these
             ' characters.
-            For Each loopE As clsSection In m_trkAllSections
-                m_strOriginalSet &= loopE.Name
+            For Each clsEachSection As clsSection In m_trkAllSections
+                m_strOriginalSet &= clsEachSection.Name
             Next
             losSectionNumber = Nothing
             If m_decWidth >= m_decMaxWidth Then
@@ -589,21 +589,21 @@ Public Class GTM
                 m_trkCurrentTrack.Clear()
                 For Each strName As String In losSet
                     m_strName = strName
-                    Dim clsSecND1 As New clsSection
+                    Dim clsNewSection As New clsSection
                     ' Find returns the first pool section with the name in m_strName, so m_strName
-                    ' has to be set just before. The direction change is applied to clsSecND1, the
+                    ' has to be set just before. The direction change is applied to clsNewSection, the
                     ' section added to the current track, not to the pool entry.
-                    Dim clsSecAD1 As clsSection = m_trkAllSections.Find(AddressOf CurrentSection)
-                    clsSecND1.CloneSection(clsSecAD1)
-                    m_trkCurrentTrack.Add(clsSecND1)
-                    If Not clsSecND1.Angle = 0 Then
+                    Dim clsPoolSection As clsSection = m_trkAllSections.Find(AddressOf CurrentSection)
+                    clsNewSection.CloneSection(clsPoolSection)
+                    m_trkCurrentTrack.Add(clsNewSection)
+                    If Not clsNewSection.Angle = 0 Then
                         If Not (intMask And I) = 0 Then
-                            clsSecND1.Angle = -clsSecND1.Angle
+                            clsNewSection.Angle = -clsNewSection.Angle
                         End If
                         intMask <<= 1
                     End If
-                    clsSecND1 = Nothing
-                    clsSecAD1 = Nothing
+                    clsNewSection = Nothing
+                    clsPoolSection = Nothing
                     If bgwSeqential.CancellationPending Then
                         Exit For
                     End If
@@ -621,17 +621,17 @@ Public Class GTM
             m_dblCounter += 1
             For Each strName As String In losSet
                 m_strName = strName
-                Dim clsSecND1 As New clsSection
-                Dim clsSecAD1 As clsSection = m_trkAllSections.Find(AddressOf CurrentSection)
-                clsSecND1.CloneSection(clsSecAD1)
-                m_trkCurrentTrack.Add(clsSecND1)
-                If Not clsSecND1.Angle = 0 Then
+                Dim clsNewSection As New clsSection
+                Dim clsPoolSection As clsSection = m_trkAllSections.Find(AddressOf CurrentSection)
+                clsNewSection.CloneSection(clsPoolSection)
+                m_trkCurrentTrack.Add(clsNewSection)
+                If Not clsNewSection.Angle = 0 Then
                     If CInt(Int(Rnd() * 2)) = 1 Then
-                        clsSecND1.Angle = -clsSecND1.Angle
+                        clsNewSection.Angle = -clsNewSection.Angle
                     End If
                 End If
-                clsSecND1 = Nothing
-                clsSecAD1 = Nothing
+                clsNewSection = Nothing
+                clsPoolSection = Nothing
             Next
             If TrackCalc(True) Then
                 CheckForLoop()
@@ -818,7 +818,7 @@ Public Class GTM
 
         Return sEachSection.Name = m_strName
 
-    End Function            'IsCurrentSection
+    End Function            'CurrentSection
 
     ''' <summary>
     ''' Line order of the file: found total, width, tolerance, track colour, centre line colour,
@@ -861,8 +861,8 @@ Public Class GTM
 
             swSave.WriteLine(m_dblCounter)
             swSave.WriteLine(m_losFoundTracks.Count)                'List of saved tracks
-            For Each strOnelot As String In m_losFoundTracks
-                swSave.WriteLine(strOnelot)
+            For Each strFoundTrack As String In m_losFoundTracks
+                swSave.WriteLine(strFoundTrack)
             Next
             If m_cdgLaneCalc.RowCount > 1 Then
                 swSave.WriteLine(m_cdgLaneCalc.RowCount - 1)
@@ -964,9 +964,9 @@ Public Class GTM
                     Next            'Every row value is defined when dgv has preset rows.
                 Next            '----Read a line for each datagridview cell row number
                 m_dblCounter = srRead.ReadLine
-                Dim intFoundLots As Double = srRead.ReadLine
-                If intFoundLots > 0 Then
-                    For k = 0 To intFoundLots - 1
+                Dim dblFoundTracks As Double = srRead.ReadLine
+                If dblFoundTracks > 0 Then
+                    For k = 0 To dblFoundTracks - 1
                         m_losFoundTracks.Add(srRead.ReadLine)
                     Next            ' .Add beginning of every row
                 End If
@@ -1415,7 +1415,7 @@ Public Class GTM
 
         Return m_strCurrentTrack = strEachSolution
 
-    End Function            'IsCurrentSolution
+    End Function            'CurrentSolution
 
     ''' <summary>
     ''' Removes every exact copy of the viewed solution, the viewed one included.
@@ -1816,15 +1816,15 @@ Public Class GTM
                 ' smallest-section length up to the centre-line length (offset width / 2) in steps
                 ' of that length. Example with a smallest section of 6: distances 6, 12, 18 and so
                 ' on.
-                For dblCurrent As Decimal = m_decSmallestSection To trkTrack2.TrackLaneLength(clsSec2, m_decWidth / 2) Step m_decSmallestSection
+                For decCurrent As Decimal = m_decSmallestSection To trkTrack2.TrackLaneLength(clsSec2, m_decWidth / 2) Step m_decSmallestSection
                     If bgwEquivalent.CancellationPending Then
                         Exit For
                     End If
 
                     ' Both tracks are measured from their own start sections at the same distance.
                     ' One point outside the tolerance is enough to end the test with False.
-                    clsSec1 = trkTrack1.CalculatePartialTrack(m_csStartSection, dblCurrent, m_decStartX, m_decStartY)
-                    clsSec2b = trkTrack2.CalculatePartialTrack(clsSec2, dblCurrent, m_decStartX, m_decStartY)
+                    clsSec1 = trkTrack1.CalculatePartialTrack(m_csStartSection, decCurrent, m_decStartX, m_decStartY)
+                    clsSec2b = trkTrack2.CalculatePartialTrack(clsSec2, decCurrent, m_decStartX, m_decStartY)
                     If Math.Abs(clsSec1.LocationX - clsSec2b.LocationX) < m_trkAllSections.Tolerance AndAlso _
                             Math.Abs(clsSec1.LocationY - clsSec2b.LocationY) < m_trkAllSections.Tolerance Then
                         IsEquivalent = True
@@ -2132,12 +2132,12 @@ Public Class GTM
             If Not strChar = "0" Then
                 If Not strChar = "1" AndAlso Not strChar = "2" Then
                     m_strName = strChar
-                    Dim clsSecND1 As New clsSection
-                    Dim clsSecAD1 As clsSection = m_trkAllSections.Find(AddressOf CurrentSection)
-                    clsSecND1.CloneSection(clsSecAD1)
-                    m_trkCurrentTrack.Add(clsSecND1)
-                    clsSecND1 = Nothing
-                    clsSecAD1 = Nothing
+                    Dim clsNewSection As New clsSection
+                    Dim clsPoolSection As clsSection = m_trkAllSections.Find(AddressOf CurrentSection)
+                    clsNewSection.CloneSection(clsPoolSection)
+                    m_trkCurrentTrack.Add(clsNewSection)
+                    clsNewSection = Nothing
+                    clsPoolSection = Nothing
                 ElseIf strChar = "1" Then
                     m_trkCurrentTrack.Last.Angle = -Math.Abs(m_trkCurrentTrack.Last.Angle)
                 Else

@@ -25,7 +25,7 @@ Public Class clsSection
     ''' </summary>
     Private m_intAngleOffSet As Integer                 'If orientation is negative, center line is 180deg out
     Private m_sdbTrackColor As Brush                    'Section color
-    Private m_sdpTrackEdge As Color = Color.Black       'Color of section border edge line
+    Private m_sdcTrackEdge As Color = Color.Black       'Color of section border edge line
     Private m_sdcCenterLineColor As Color = Color.White  'Center line color (white should blend into background)
     Const c_decDegToRad As Decimal = Math.PI / 180   'Degrees to radians conversion factor
     Public Property Name() As String                        'Property: Section name
@@ -174,10 +174,10 @@ Public Class clsSection
 
     Public Property TrackEdge() As Color      'Property: Color of the section border edge
         Get
-            Return m_sdpTrackEdge
+            Return m_sdcTrackEdge
         End Get
-        Set(ByVal ctTrackEdge As Color)
-            m_sdpTrackEdge = ctTrackEdge
+        Set(ByVal sdcTrackEdge As Color)
+            m_sdcTrackEdge = sdcTrackEdge
         End Set
     End Property
 

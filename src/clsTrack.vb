@@ -287,9 +287,9 @@ Public Class clsTrack
     ''' the sections were left in.
     ''' </summary>
     Public Sub PaintTrack(ByVal sdbTrackColor As Brush, ByVal sdcCenterLineColor As Color, _
-                          ByVal csStarSection As clsSection)
+                          ByVal csStartSection As clsSection)
         Dim grfGraphic As Graphics = GTM.CreateGraphics
-        With csStarSection
+        With csStartSection
             .TrackColor = sdbTrackColor
             .CenterLineColor = sdcCenterLineColor
             .DrawSection(grfGraphic)
