@@ -25,11 +25,11 @@ Public Class CustomDataGridView
                         End If
                     Next
                     ' Keys.A to Keys.Z are contiguous, and a key with modifiers falls outside that
-                    ' range. Editing begins, an accepted letter is written, and Tab moves on; Cancel on
-                    ' the save prompt keeps the name. Every other key in this column, Return and Tab
-                    ' included, is swallowed.
+                    ' range. Editing begins, unless Mono began it on the keystroke, an accepted letter is
+                    ' written, and Tab moves on; Cancel on the save prompt keeps the name. Every other key
+                    ' in this column, Return and Tab included, is swallowed.
                     If blnUsedLetter = False And (keyData >= Keys.A And keyData <= Keys.Z) Then
-                        If Not Me.BeginEdit(True) Then Return True
+                        If Not (Me.IsCurrentCellInEditMode OrElse Me.BeginEdit(True)) Then Return True
                         Me.CurrentCell.Value = keyData.ToString
                         ' Mono reads the new row's values as empty, so the letter also goes into the editor.
                         Me.EditingControl.Text = keyData.ToString

@@ -40,6 +40,12 @@ Public Class GridTests
                 Refused(Keys.K)
                 Assert.Equal(1, cdgGrid.CurrentCell.ColumnIndex)
                 Assert.Equal("K", Cell(2, "SectionName").Value)
+                ' Under Mono a refused letter already starts editing; an accepted one still goes in.
+                cdgGrid.CurrentCell = Cell(3, "SectionName")
+                cdgGrid.BeginEdit(True)
+                Refused(Keys.L)
+                Assert.Equal(1, cdgGrid.CurrentCell.ColumnIndex)
+                Assert.Equal("L", Cell(3, "SectionName").Value)
             End Sub)
     End Sub
 
